@@ -1,5 +1,5 @@
 Namespace ImageBase64
-Module module_Exceptions
+Public Module module_Exceptions
 
     ''' <summary>
     ''' Every class here starts its message with a fixed prefix. Any extra text follows on a new
@@ -74,6 +74,19 @@ Module module_Exceptions
         End Sub
     End Class
 
+
+    ''' <summary>
+    ''' Carries a default message naming SetData and unsupported data.
+    ''' </summary>
+    Public Class InvalidSetDataCallException
+        Inherits Exception
+        Public Sub New()
+            MyBase.New(Message:="The SetData() function caught unsupported data.")
+        End Sub
+        Public Sub New(ByVal message As String)
+            MyBase.New(Message:=message)
+        End Sub
+    End Class
 
 End Module
 End Namespace
