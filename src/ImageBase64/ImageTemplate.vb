@@ -47,6 +47,19 @@ Partial Public Class ImageTemplate
         Return True
     End Function
 
+    ''' <summary>
+    ''' Asks for a picture file and stores it as base64; the element keeps its rect.
+    ''' </summary>
+    Public Overrides Function OpenConfigDialog() As System.Windows.Forms.DialogResult
+        Using PictureDialog As New System.Windows.Forms.OpenFileDialog With {.Filter = "Images|*.png;*.bmp;*.gif;*.jpg;*.jpeg"}
+            If Not PictureDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then Return System.Windows.Forms.DialogResult.Cancel
+            Using Picture As New Bitmap(PictureDialog.FileName)
+                Me.B64Data = GetBase64FromBitmap(Picture)
+            End Using
+        End Using
+        Return System.Windows.Forms.DialogResult.OK
+    End Function
+
     Public Overrides Function RenderElement(ByRef CanvasContextHandler As Drawing.Graphics, Optional ByRef Messages As List(Of String) = Nothing) As Boolean
         Dim ImageData As Bitmap
         Try

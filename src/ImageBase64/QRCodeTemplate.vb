@@ -24,6 +24,16 @@ Partial Public Class QRCodeTemplate
     ''' Data is late bound and must offer ContainsKey and Item, as a JObject does. A missing or
     ''' empty "text" returns False and leaves the rect untouched.
     ''' </summary>
+    ''' <summary>
+    ''' Asks for the text to encode. Cancel, or an empty text, leaves the element as it was.
+    ''' </summary>
+    Public Overrides Function OpenConfigDialog() As System.Windows.Forms.DialogResult
+        Dim NewText As String = InputBox("Text to encode", "QR code", Me.Text)
+        If String.IsNullOrEmpty(NewText) Then Return System.Windows.Forms.DialogResult.Cancel
+        Me.Text = NewText
+        Return System.Windows.Forms.DialogResult.OK
+    End Function
+
     Public Overrides Function SetData(ByVal Data As Object) As Boolean
         MyBase.SetData(Data)
         If Not Data.ContainsKey("text") Then
