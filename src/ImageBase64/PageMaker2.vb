@@ -98,7 +98,7 @@ Public Class PageMaker2
             xPos -= ((PictureBox1.Width - PictureBox1.Image.Width) / 2)
         End If
 
-        Canvas.SelectElement(Elements, New Point(e.X, e.Y))
+        Canvas.SelectElement(Elements, New Point(xPos, yPos))
         Canvas.DebugLastPoint = New Point(e.X, e.Y)
 
         UpdatePreview(ShowOvelay)
@@ -126,7 +126,7 @@ Public Class PageMaker2
             xPos -= ((PictureBox1.Width - PictureBox1.Image.Width) / 2)
         End If
 
-        Dim MyElement = Canvas.GetElementEditor(Elements, New Point(e.X, e.Y))
+        Dim MyElement = Canvas.GetElementEditor(Elements, New Point(xPos, yPos))
         Canvas.DebugLastPoint = New Point(e.X, e.Y)
         If MyElement IsNot Nothing Then
             MyElement.OpenConfigDialog()
