@@ -149,7 +149,7 @@ Public Class TabPanel
             For Each Pg As TabPanelPage In Me._Pages
                 ' The Contains check keeps a page from being added twice, since every list change
                 ' runs this loop again.
-                If Not Me.Controls.Contains(Pg) Then Me.Controls.Add(Pg)
+                If Not Me._ContentContainer.Controls.Contains(Pg) Then Me._ContentContainer.Controls.Add(Pg)
             Next
             Dim tempLoc As Point
             Dim tempSize As Size
@@ -170,16 +170,11 @@ Public Class TabPanel
                     tempLoc = New Point(0, 0)
                     tempSize = New Size(Me.Width - 30, Me.Height)
             End Select
-            For Each SearchControl As Control In Me.Controls
-                ' The test matches the exact type only, so subclasses of TabPanelPage are not
-                ' moved or sized.
-                If SearchControl.GetType Is GetType(TabPanelPage) Then
-                    With SearchControl
-                        .Location = tempLoc
-                        .Size = tempSize
-                    End With
-                End If
-            Next
+            ' The pages fill the container, which takes the page area.
+            With Me._ContentContainer
+                .Location = tempLoc
+                .Size = tempSize
+            End With
         End If
     End Sub
     Private Sub RegisterHandlers()
@@ -187,6 +182,8 @@ Public Class TabPanel
         ' relayout.
         AddHandler Me._Pages.ListChanged, AddressOf Me.ListChanged
         AddHandler Me._Pages.AddingNew, AddressOf Me.AddNew
+        AddHandler Me._ContentContainer.ControlAdded, AddressOf Me.ContentAdded
+        AddHandler Me._ContentContainer.ControlRemoved, AddressOf Me.ContentRemoved
     End Sub
 
     Private Sub AddNew(ByVal sender As Object, ByVal e As AddingNewEventArgs)
