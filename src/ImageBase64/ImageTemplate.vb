@@ -22,9 +22,9 @@ Partial Public Class ImageTemplate
     ''' nothing here and returns True.
     ''' </summary>
     Public Overrides Function SetData(ByVal Data As Object) As Boolean
-        MyBase.SetData(Data)
         Select Case Data.GetType.ToString.ToLower
             Case "newtonsoft.json.linq.jobject"
+                MyBase.SetData(Data)
                 Dim DataObject As Newtonsoft.Json.Linq.JObject = CType(Data, JObject)
                 ' If "data" is missing, the earlier B64Data is kept and the method still returns
                 ' True.
