@@ -9,6 +9,16 @@ Public Class EditorTests
         Return Element
     End Function
 
+    ''' <summary>
+    ''' Opens the element's editor as a double-click does, edits it, and presses one of its buttons.
+    ''' </summary>
+    Private Shared Function EditAndPress(Element As TemplateElement, Edit As Action(Of Form), Button As String) As DialogResult
+        Return Answer(AddressOf Element.OpenConfigDialog, Sub(Dialog)
+                                                            Edit(Dialog)
+                                                            Find(Of Button)(Dialog, Button).PerformClick()
+                                                        End Sub)
+    End Function
+
     <Fact>
     Public Sub TextEditorWritesBackOnAcceptOnly()
         Dim Element As TextTemplate = Load(New TextTemplate, "{'text': 'Old', 'font': {'family': 'Arial', 'size': 10, 'color': '#ff0000'}}")
@@ -24,19 +34,13 @@ Public Class EditorTests
                                           Editor.pnlColor.BackColor = Color.Blue
                                       End Sub
 
-        Assert.Equal(DialogResult.Cancel, Answer(AddressOf Element.OpenConfigDialog, Sub(Dialog)
-                                                                                       Edit(Dialog)
-                                                                                       CType(Dialog, TextEditor).FlatButton1.PerformClick()
-                                                                                   End Sub))
+        Assert.Equal(DialogResult.Cancel, EditAndPress(Element, Edit, "Cancel"))
         Assert.Equal("Old", Element.Text)
         Assert.Equal(10, Element.FontSize)
         Assert.False(Element.Bold)
         Assert.Equal(OldSize, Element.Size)
 
-        Assert.Equal(DialogResult.OK, Answer(AddressOf Element.OpenConfigDialog, Sub(Dialog)
-                                                                                   Edit(Dialog)
-                                                                                   CType(Dialog, TextEditor).FlatButton2.PerformClick()
-                                                                               End Sub))
+        Assert.Equal(DialogResult.OK, EditAndPress(Element, Edit, "Accept"))
         Assert.Equal("A longer text", Element.Text)
         Assert.Equal(20, Element.FontSize)
         Assert.True(Element.Bold And Element.Underlined)
@@ -58,16 +62,10 @@ Public Class EditorTests
                                           Editor.txtOrganization.Text = "Example"
                                       End Sub
 
-        Assert.Equal(DialogResult.Cancel, Answer(AddressOf Element.OpenConfigDialog, Sub(Dialog)
-                                                                                       Edit(Dialog)
-                                                                                       CType(Dialog, vCardEditor).FlatButton1.PerformClick()
-                                                                                   End Sub))
+        Assert.Equal(DialogResult.Cancel, EditAndPress(Element, Edit, "Cancel"))
         Assert.Equal({"Jane", "jane@example.com", Nothing, Nothing, Nothing}, {Element.Name, Element.Email, Element.Phone, Element.Address, Element.Organization})
 
-        Assert.Equal(DialogResult.OK, Answer(AddressOf Element.OpenConfigDialog, Sub(Dialog)
-                                                                                   Edit(Dialog)
-                                                                                   CType(Dialog, vCardEditor).FlatButton2.PerformClick()
-                                                                               End Sub))
+        Assert.Equal(DialogResult.OK, EditAndPress(Element, Edit, "Accept"))
         Assert.Equal({"John", "jane@example.com", "123", "Main St", "Example"}, {Element.Name, Element.Email, Element.Phone, Element.Address, Element.Organization})
     End Sub
 
@@ -83,17 +81,11 @@ Public Class EditorTests
                                           Editor.pnlFillColor.BackColor = Color.Blue
                                       End Sub
 
-        Assert.Equal(DialogResult.Cancel, Answer(AddressOf Element.OpenConfigDialog, Sub(Dialog)
-                                                                                       Edit(Dialog)
-                                                                                       CType(Dialog, RectangleEditor).FlatButton1.PerformClick()
-                                                                                   End Sub))
+        Assert.Equal(DialogResult.Cancel, EditAndPress(Element, Edit, "Cancel"))
         Assert.Equal(New Rectangle(1, 2, 30, 40), Element.Rect)
         Assert.Equal(3, Element.BorderSize)
 
-        Assert.Equal(DialogResult.OK, Answer(AddressOf Element.OpenConfigDialog, Sub(Dialog)
-                                                                                   Edit(Dialog)
-                                                                                   CType(Dialog, RectangleEditor).FlatButton2.PerformClick()
-                                                                               End Sub))
+        Assert.Equal(DialogResult.OK, EditAndPress(Element, Edit, "Accept"))
         Assert.Equal(New Rectangle(1, 20, 300, 40), Element.Rect)
         Assert.Equal(5, Element.BorderSize)
         Assert.Equal(Color.Blue.ToArgb(), Element.BackColor.ToArgb())

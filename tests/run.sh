@@ -8,7 +8,7 @@ dotnet build tests/Tests.vbproj -nologo -v q
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 log=$(mktemp)
 set +e
-LD_PRELOAD="$PWD/stubs/libuser32.so" xvfb-run -a mono "$runner" tests/bin/Debug/net48/Tests.dll "$@" | tee "$log"
+LD_PRELOAD="$PWD/stubs/libuser32.so" timeout 900 xvfb-run -a mono "$runner" tests/bin/Debug/net48/Tests.dll "$@" | tee "$log"
 status=${PIPESTATUS[0]}
 set -e
 sed -n 's/.*Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\), Skipped: \([0-9]*\).*/tests: \1 \2 \3 \4/p' "$log" |
