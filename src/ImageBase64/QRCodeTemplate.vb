@@ -21,10 +21,6 @@ Partial Public Class QRCodeTemplate
     End Property
 
     ''' <summary>
-    ''' Data is late bound and must offer ContainsKey and Item, as a JObject does. A missing or
-    ''' empty "text" returns False and leaves the rect untouched.
-    ''' </summary>
-    ''' <summary>
     ''' Asks for the text to encode. Cancel, or an empty text, leaves the element as it was.
     ''' </summary>
     Public Overrides Function OpenConfigDialog() As System.Windows.Forms.DialogResult
@@ -34,6 +30,10 @@ Partial Public Class QRCodeTemplate
         Return System.Windows.Forms.DialogResult.OK
     End Function
 
+    ''' <summary>
+    ''' Data is late bound and must offer ContainsKey and Item, as a JObject does. A missing or
+    ''' empty "text" returns False and leaves the rect untouched.
+    ''' </summary>
     Public Overrides Function SetData(ByVal Data As Object) As Boolean
         MyBase.SetData(Data)
         If Not Data.ContainsKey("text") Then
