@@ -24,6 +24,10 @@ Public Module module_Exceptions
         End Sub
     End Class
 
+    ''' <summary>
+    ''' Thrown by ImageTemplate.RenderElement when the stored base64 text cannot be turned into a
+    ''' bitmap.
+    ''' </summary>
     Public NotInheritable Class StringToBitmapConvertionException
         Inherits System.Exception
         Sub New()
