@@ -53,7 +53,6 @@ Namespace PriteMex.UI
             Set(value As FormBorderStyle)
                 prop_FormBorderStyle = value
                 PerformLayout()
-                Invalidate()
             End Set
         End Property
 
@@ -189,13 +188,17 @@ Namespace PriteMex.UI
             Return Files
         End Function
 
-        Protected Overrides Sub OnDragEnter(e As DragEventArgs)
+        Private Sub ShowDropEffect(e As DragEventArgs)
             e.Effect = If(GetAcceptedFiles(e.Data) Is Nothing, DragDropEffects.None, DragDropEffects.Copy)
+        End Sub
+
+        Protected Overrides Sub OnDragEnter(e As DragEventArgs)
+            ShowDropEffect(e)
             MyBase.OnDragEnter(e)
         End Sub
 
         Protected Overrides Sub OnDragOver(e As DragEventArgs)
-            e.Effect = If(GetAcceptedFiles(e.Data) Is Nothing, DragDropEffects.None, DragDropEffects.Copy)
+            ShowDropEffect(e)
             MyBase.OnDragOver(e)
         End Sub
 
