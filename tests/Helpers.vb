@@ -69,6 +69,13 @@ Friend Module Helpers
     End Function
 
     ''' <summary>
+    ''' What a drop of these files on a window hands to it.
+    ''' </summary>
+    Function FileDrop(ParamArray Files() As String) As DragEventArgs
+        Return New DragEventArgs(New DataObject(DataFormats.FileDrop, Files), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+    End Function
+
+    ''' <summary>
     ''' Writes a template, given with single quotes for double quotes, to a new file.
     ''' </summary>
     Function WriteTemplate(Json As String) As String

@@ -10,7 +10,7 @@ Public Class PageTests
         Inherits PageMaker2
 
         Sub Drop(ParamArray Files() As String)
-            OnDragDrop(New DragEventArgs(New DataObject(DataFormats.FileDrop, Files), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+            OnDragDrop(FileDrop(Files))
         End Sub
 
         Function Preview() As Bitmap

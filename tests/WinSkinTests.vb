@@ -12,7 +12,7 @@ Public Class WinSkinTests
         Public DragDrops As Integer = 0
 
         Sub Drop(ParamArray Files() As String)
-            OnDragDrop(New DragEventArgs(New DataObject(DataFormats.FileDrop, Files), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+            OnDragDrop(FileDrop(Files))
         End Sub
 
         Sub Mouse(Down As Point, MovedTo As Point)
