@@ -38,6 +38,7 @@ Public Class PageTests
             Assert.Equal(New Size(404, 288), Main.Size)
             Assert.Equal(New Size(400, 260), Main.Preview.Size)
             Assert.Equal(Color.Lime.ToArgb(), Main.Preview.GetPixel(200, 240).ToArgb())
+            Assert.InRange(DarkPixels(Main.Preview, New Rectangle(60, 10, 80, 20)), 50, 1200)
             Assert.InRange(DarkPixels(Main.Preview, New Rectangle(20, 50, 150, 150)), 2000, 20000)
             Assert.InRange(DarkPixels(Main.Preview, New Rectangle(230, 50, 150, 150)), 2000, 20000)
             Assert.Equal(0, DarkPixels(Main.Preview, New Rectangle(300, 10, 60, 20)))

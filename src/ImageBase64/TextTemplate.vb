@@ -49,7 +49,7 @@ Public Class TextTemplate
         End Get
     End Property
 
-    Public Property Color As Color
+    Public Property Color As Color = Color.Black
 
     Public Property FontFamily As String = "Arial"
     Public Property FontSize As Integer = 8
