@@ -95,22 +95,23 @@ Public Class TextTemplate
     End Function
 
     Public Overrides Function RenderElement(ByRef CanvasContextHandler As System.Drawing.Graphics, Optional ByRef Messages As List(Of String) = Nothing) As Boolean
-        Using Br As New SolidBrush(Me.Color)
+        ' Font builds a new font on every call, so each caller disposes the one it gets.
+        Using Br As New SolidBrush(Me.Color), TextFont As Font = Me.Font
 
-            CanvasContextHandler.DrawString(Me.Text, Me.Font, Br, Me.Location)
+            CanvasContextHandler.DrawString(Me.Text, TextFont, Br, Me.Location)
         End Using
         Return True
     End Function
 
     Private Sub CalculateSize()
-        Using NewSizeCalc As Graphics = Graphics.FromImage(New Bitmap(1, 1))
+        Using SizeCalcBitmap As New Bitmap(1, 1), NewSizeCalc As Graphics = Graphics.FromImage(SizeCalcBitmap), TextFont As Font = Me.Font
 
             Dim StringToMeasure = Me.Text
             ' Empty text is measured as "0", so an empty element keeps a one-line height.
             If String.IsNullOrEmpty(StringToMeasure) Then
                 StringToMeasure = "0"
             End If
-            Dim StringMeasures As SizeF = NewSizeCalc.MeasureString(StringToMeasure, Me.Font)
+            Dim StringMeasures As SizeF = NewSizeCalc.MeasureString(StringToMeasure, TextFont)
 
             ' CInt rounds half to even, so a width of 40.5 becomes 40 and 41.5 becomes 42.
             Me.Size = New Size(CInt(StringMeasures.Width), CInt(StringMeasures.Height))
