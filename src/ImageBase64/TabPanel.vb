@@ -144,6 +144,10 @@ Public Class TabPanel
                     .Visible = True
                 End With
         End Select
+        ' A page taken out of the list leaves the page area too.
+        For Each Pg As TabPanelPage In Me._ContentContainer.Controls.OfType(Of TabPanelPage).ToList()
+            If Not Me._Pages.Contains(Pg) Then Me._ContentContainer.Controls.Remove(Pg)
+        Next
         If Me._Pages.Count > 0 Then
             'Add found pages into the controlls
             For Each Pg As TabPanelPage In Me._Pages
@@ -162,7 +166,7 @@ Public Class TabPanel
                     tempSize = New Size(Me.Width, Me.Height - 30)
                 Case TabMode.Down
                     tempLoc = New Point(0, 0)
-                    tempSize = New Size(Me.Width, Me.Height)
+                    tempSize = New Size(Me.Width, Me.Height - 30)
                 Case TabMode.Left
                     tempLoc = New Point(30, 0)
                     tempSize = New Size(Me.Width - 30, Me.Height)
