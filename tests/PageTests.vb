@@ -42,6 +42,11 @@ Public Class PageTests
             Assert.InRange(DarkPixels(Main.Preview, New Rectangle(20, 50, 150, 150)), 2000, 20000)
             Assert.InRange(DarkPixels(Main.Preview, New Rectangle(230, 50, 150, 150)), 2000, 20000)
             Assert.Equal(0, DarkPixels(Main.Preview, New Rectangle(300, 10, 60, 20)))
+
+            Main.Drop(WriteTemplate("{'size': {'width': 100, 'height': 50}, 'backcolor': '#00ff00', 'elements': []}"))
+            Assert.Empty(ElementsOf(Main))
+            Assert.Equal(New Size(100, 50), Main.Preview.Size)
+            Assert.Equal(Color.Lime.ToArgb(), Main.Preview.GetPixel(50, 25).ToArgb())
         End Using
     End Sub
 

@@ -372,12 +372,12 @@ Public Class PageMaker2
     End Sub
 
     ''' <summary>
-    ''' With no elements this does nothing. If rendering throws, the previous image stays in place.
-    ''' The rendered bitmap is copied into a new Bitmap before display.
+    ''' Before a template is loaded this does nothing. If rendering throws, the previous image stays
+    ''' in place. The rendered bitmap is copied into a new Bitmap before display.
     ''' </summary>
     Private Sub UpdatePreview(Optional ShowOverlay As Boolean = False)
         If Elements Is Nothing Then Exit Sub
-        If Elements.Count <= 0 Then Exit Sub
+        If Canvas Is Nothing Then Exit Sub
 
         Canvas.ShowEditableBorders = ShowOverlay
         Dim GenImage As Bitmap
