@@ -159,7 +159,7 @@ Public Class PageTests
                    End Sub)
             Assert.Equal("https://example.com", QrCode.Text)
 
-            Answer(Function() MousePreview(Main, "MouseDoubleClick", 100, 100),
+            Answer(Function() MousePreview(Main, "MouseDoubleClick", 2 + 169, 2 + 199),
                    Sub(Dialog)
                        Assert.Equal("https://example.com", Find(Of TextBox)(Dialog).Text)
                        Find(Of TextBox)(Dialog).Text = "changed"
