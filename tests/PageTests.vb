@@ -150,7 +150,7 @@ Public Class PageTests
             Main.Show()
             Main.Drop(ExampleTemplate())
             Dim QrCode As QRCodeTemplate = CType(ElementsOf(Main)(2), QRCodeTemplate)
-            Dim Before As Bitmap = Main.Preview
+            Dim Before As New Bitmap(Main.Preview)
 
             Answer(Function() MousePreview(Main, "MouseDoubleClick", 100, 100),
                    Sub(Dialog)

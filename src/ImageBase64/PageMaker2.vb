@@ -176,7 +176,10 @@ Public Class PageMaker2
                 .Alignment = StringAlignment.Center
             End With
             img.DrawString(MyText, myfont, Brushes.White, MyRect, MyFormat)
+            myfont.Dispose()
+            MyFormat.Dispose()
         End Using
+        MyPen.Dispose()
 
         Return MyImage
     End Function
@@ -308,7 +311,8 @@ Public Class PageMaker2
         Try
             ' This is a trial render only to collect render messages; the bitmap is discarded. An
             ' exception here is ignored, so loading still reports success.
-            Dim Test = New Bitmap(Canvas.GetBitmap(Elements, MyRenderMessages))
+            Using Rendered As Bitmap = Canvas.GetBitmap(Elements, MyRenderMessages), Test As New Bitmap(Rendered)
+            End Using
         Catch ex As Exception
         End Try
 
@@ -382,12 +386,16 @@ Public Class PageMaker2
         Canvas.ShowEditableBorders = ShowOverlay
         Dim GenImage As Bitmap
         Try
-            GenImage = New Bitmap(Canvas.GetBitmap(Elements))
+            Using Rendered As Bitmap = Canvas.GetBitmap(Elements)
+                GenImage = New Bitmap(Rendered)
+            End Using
         Catch ex As Exception
             Debug.WriteLine("UpdatePreview:ERROR " & ex.ToString)
             Exit Sub
         End Try
+        Dim OldImage As Image = PictureBox1.Image
         PictureBox1.Image = GenImage
+        If OldImage IsNot Nothing Then OldImage.Dispose()
     End Sub
 
 #End Region
