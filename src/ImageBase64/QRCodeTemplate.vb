@@ -57,7 +57,11 @@ Partial Public Class QRCodeTemplate
 
             ' GetGraphic renders 20 pixels per module, and the bitmap is then scaled to the stored
             ' rect.
-            CanvasContextHandler.DrawImage(qrCode.GetGraphic(20), Me.Location.X, Me.Location.Y, Me.Size.Width, Me.Size.Height)
+            Dim QrImage As Bitmap = qrCode.GetGraphic(20)
+            CanvasContextHandler.DrawImage(QrImage, Me.Location.X, Me.Location.Y, Me.Size.Width, Me.Size.Height)
+            QrImage.Dispose()
+            qrCode.Dispose()
+            qrData.Dispose()
         End Using
         Return True
     End Function

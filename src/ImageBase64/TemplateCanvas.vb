@@ -46,7 +46,9 @@ Namespace ImageBase64
 
                                 GraphicsContext.SmoothingMode = SmoothingMode.AntiAlias
                                 GraphicsContext.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
-                                GraphicsContext.FillRectangle(New SolidBrush(Me.BackgroundColor), New Rectangle(0, 0, Me.Size.Width, Me.Size.Height))
+                                Using BackgroundBrush As New SolidBrush(Me.BackgroundColor)
+                                    GraphicsContext.FillRectangle(BackgroundBrush, New Rectangle(0, 0, Me.Size.Width, Me.Size.Height))
+                                End Using
 
                                 ' BorderSize only switches the frame on; the frame is always one
                                 ' black pixel wide. The far lines use Width - 1 and Height - 1 to
