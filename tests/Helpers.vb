@@ -76,7 +76,7 @@ Friend Module Helpers
     End Function
 
     ''' <summary>
-    ''' Writes a template, given with single quotes for double quotes, to a new file.
+    ''' Writes a template, given with single quotes for double quotes, to a new file in UTF-8.
     ''' </summary>
     Function WriteTemplate(Json As String) As String
         Dim FileName As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".json")
@@ -91,7 +91,7 @@ Friend Module Helpers
     Function ExampleTemplate() As String
         Return WriteTemplate("{'size': {'width': 400, 'height': 260}, 'backcolor': '#ffffff', 'elements': [" &
             "{'type': 'image', 'data': '" & PictureBase64(Color.Blue) & "', 'rect': {'x': 10, 'y': 10, 'width': 30, 'height': 30}, 'editable': true}," &
-            "{'type': 'text', 'text': 'Jane Doe', 'point': {'x': 60, 'y': 10}, 'editable': true, 'font': {'family': 'Arial', 'size': 16}}," &
+            "{'type': 'text', 'text': 'Jane Doë', 'point': {'x': 60, 'y': 10}, 'editable': true, 'font': {'family': 'Arial', 'size': 16}}," &
             "{'type': 'qrtext', 'text': 'https://example.com', 'rect': {'x': 20, 'y': 50, 'width': 150, 'height': 150}, 'editable': true}," &
             "{'type': 'qrvcard', 'name': 'Jane', 'phone': '123', 'rect': {'x': 230, 'y': 50, 'width': 150, 'height': 150}, 'editable': true}," &
             "{'type': 'rectangle', 'rect': {'x': 0, 'y': 220, 'width': 400, 'height': 40}, 'backcolor': '#00ff00'}," &

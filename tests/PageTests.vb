@@ -35,6 +35,7 @@ Public Class PageTests
             Main.Drop(ExampleTemplate())
 
             Assert.Equal({GetType(ImageTemplate), GetType(TextTemplate), GetType(QRCodeTemplate), GetType(QRvCardTemplate), GetType(RectangleTemplate), GetType(TextTemplate)}, ElementsOf(Main).Select(Function(e) e.GetType()))
+            Assert.Equal("Jane Doë", CType(ElementsOf(Main)(1), TextTemplate).Text)
             Assert.Equal(New Size(404, 288), Main.Size)
             Assert.Equal(New Size(400, 260), Main.Preview.Size)
             Assert.Equal(Color.Lime.ToArgb(), Main.Preview.GetPixel(200, 240).ToArgb())

@@ -234,7 +234,7 @@ Public Class PageMaker2
     ''' <param name="FileName">Path of the template file</param>
     Private Function LoadFile(FileName As String) As Boolean
         Dim MySchemaFile As String = GetEmbeddedResource("ImageBase64.schema_main.json")
-        Dim MyJson As String = My.Computer.FileSystem.ReadAllText(FileName, System.Text.Encoding.Default)
+        Dim MyJson As String = My.Computer.FileSystem.ReadAllText(FileName, System.Text.Encoding.UTF8)
         Dim MyErrorList As New List(Of String)
         ' Validation runs before anything is cleared, so a rejected file leaves the current
         ' project and preview as they were.
