@@ -138,6 +138,7 @@ Module HSBColor
                 Convert.ToByte(StringGreen, 16), Convert.ToByte(StringBlue, 16)
             )
             Dim Output As New b
+            Output.Alpha = newColor.A
             Output.Hue = newColor.GetHue()
             Output.Saturation = newColor.GetSaturation()
             Output.Brightness = newColor.GetBrightness()
