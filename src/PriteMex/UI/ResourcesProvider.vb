@@ -168,7 +168,7 @@ Namespace PriteMex.UI
 				' hides the content below.
 				defaultTheme.Colors.Add("overlay_default", Color.FromArgb(64, 255, 255, 255))
 				defaultTheme.Colors.Add("overlay_filedrop", Color.FromArgb(64, 128, 0, 128))
-				defaultTheme.Colors.Add("overlay_stringdrop", Color.FromArgb(245, 245, 245))
+				defaultTheme.Colors.Add("overlay_stringdrop", Color.FromArgb(64, 245, 245, 245))
 				defaultTheme.Colors.Add("overlay_correct", Color.FromArgb(64, 0, 128, 0))
 				defaultTheme.Colors.Add("overlay_error", Color.FromArgb(64, 255, 47, 42))
 				defaultTheme.Colors.Add("overlay_warning", Color.FromArgb(64, 255, 200, 0))
