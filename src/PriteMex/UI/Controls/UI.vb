@@ -116,7 +116,7 @@ Namespace PriteMex.UI.Controls
 
         Protected Overrides Sub OnMouseMove(e As MouseEventArgs)
             MyBase.OnMouseMove(e)
-            If e.Button = Windows.Forms.MouseButtons.Left And Not ClientRectangle.Contains(e.Location) And LastState = ButtonState.Disabled Then
+            If e.Button = Windows.Forms.MouseButtons.Left And Not ClientRectangle.Contains(e.Location) And LastState = ButtonState.Pressed Then
                 OnMouseLeave(e)
             End If
         End Sub
@@ -474,7 +474,9 @@ Namespace PriteMex.UI.Controls
                                 e.Graphics.DrawRectangle(ptn, boxArea)
                                 If Checked Then
                                     ' Check mark sized at half the box size in points.
-                                    TextRenderer.DrawText(e.Graphics, ChrW(&H2714), New Font("Arial", CSng(prop_BoxSize / 2), FontStyle.Regular), boxArea, ForeColor, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.NoPadding)
+                                    Using checkFont As New Font("Arial", CSng(prop_BoxSize / 2), FontStyle.Regular)
+                                        TextRenderer.DrawText(e.Graphics, ChrW(&H2714), checkFont, boxArea, ForeColor, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.NoPadding)
+                                    End Using
                                 End If
                                 ' Text starts one padding to the right of the box.
                                 Dim textBox As New Rectangle(boxArea.X + boxArea.Width + prop_BoxPadding, 0, (Width - prop_BoxPadding) + prop_BoxSize + prop_BoxPadding, Height)
