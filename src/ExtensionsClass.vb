@@ -15,7 +15,7 @@ Module HSBColor
         Dim Luminosity As Single = Color.GetBrightness() + Brightness
         ' The three-argument FromAHSB sets alpha to 255, so the result is opaque whatever the
         ' input alpha.
-        Return b.FromAHSB(color.GetHue(), color.GetSaturation(), Luminosity)
+        Return AHSBColor.FromAHSB(color.GetHue(), color.GetSaturation(), Luminosity)
     End Function
 
     Public Function GetColor(ByVal ColorValue As UInt32) As Drawing.Color
@@ -49,9 +49,9 @@ Module HSBColor
     ''' Hue is in degrees. Saturation and brightness are 0–1, as GetHue, GetSaturation and
     ''' GetBrightness return them.
     ''' </summary>
-    Public Structure b
-        Public Shared Widening Operator CType(color As Color) As b
-            Dim Result As New b
+    Public Structure AHSBColor
+        Public Shared Widening Operator CType(color As Color) As AHSBColor
+            Dim Result As New AHSBColor
             Result.Alpha = color.A
             Result.Hue = color.GetHue()
             Result.Brightness = color.GetBrightness()
@@ -59,7 +59,7 @@ Module HSBColor
             Return Result
         End Operator
 
-        Public Shared Widening Operator CType(hslColor As b) As Color
+        Public Shared Widening Operator CType(hslColor As AHSBColor) As Color
 
             ' Both branches produce an opaque colour. Alpha is not carried over. With zero
             ' saturation the colour is grey, so brightness 0.5 gives 128 on every channel.
@@ -121,7 +121,7 @@ Module HSBColor
         Public Property Saturation As Single
         Public Property Brightness As Single
 
-        Public Shared Function FromARGBHex(ColorCode As String) As b
+        Public Shared Function FromARGBHex(ColorCode As String) As AHSBColor
 
             ' Longer codes keep their first 8 digits. Shorter codes are padded on the left with
             ' "F", so "80FF00" becomes "FF80FF00" with full alpha. Any non-hex digit makes
@@ -137,7 +137,7 @@ Module HSBColor
                 Convert.ToByte(StringAlfa, 16), Convert.ToByte(StringRed, 16),
                 Convert.ToByte(StringGreen, 16), Convert.ToByte(StringBlue, 16)
             )
-            Dim Output As New b
+            Dim Output As New AHSBColor
             Output.Alpha = newColor.A
             Output.Hue = newColor.GetHue()
             Output.Saturation = newColor.GetSaturation()
@@ -146,8 +146,8 @@ Module HSBColor
             Return Output
         End Function
 
-        Public Shared Function FromAHSB(Alpha As Byte, Hue As Single, Saturation As Single, Brightness As Single) As b
-            Dim Output As New b
+        Public Shared Function FromAHSB(Alpha As Byte, Hue As Single, Saturation As Single, Brightness As Single) As AHSBColor
+            Dim Output As New AHSBColor
             Output.Alpha = Alpha
             Output.Hue = Hue
             Output.Saturation = Saturation
@@ -155,7 +155,7 @@ Module HSBColor
             Return Output
         End Function
 
-        Public Shared Function FromAHSB(Hue As Single, Saturation As Single, Brightness As Single) As b
+        Public Shared Function FromAHSB(Hue As Single, Saturation As Single, Brightness As Single) As AHSBColor
             Return FromAHSB(255, Hue, Saturation, Brightness)
         End Function
     End Structure

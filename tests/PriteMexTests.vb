@@ -120,12 +120,12 @@ Public Class PriteMexTests
         Assert.False(HSBColor.IsHexadecimal(""))
         Assert.False(HSBColor.IsHexadecimal("FG"))
 
-        Dim Grey As Color = HSBColor.b.FromAHSB(0, 0, 0.5)
+        Dim Grey As Color = HSBColor.AHSBColor.FromAHSB(0, 0, 0.5)
         Assert.Equal(Color.FromArgb(128, 128, 128), Grey)
-        Dim Green As Color = HSBColor.b.FromARGBHex("80FF00")
+        Dim Green As Color = HSBColor.AHSBColor.FromARGBHex("80FF00")
         Assert.Equal(Color.FromArgb(128, 255, 0), Green)
-        Assert.Equal(Color.FromArgb(255, 0, 0), CType(CType(Color.FromArgb(255, 0, 0), HSBColor.b), Color))
-        Assert.Throws(Of FormatException)(Function() HSBColor.b.FromARGBHex("zz"))
+        Assert.Equal(Color.FromArgb(255, 0, 0), CType(CType(Color.FromArgb(255, 0, 0), HSBColor.AHSBColor), Color))
+        Assert.Throws(Of FormatException)(Function() HSBColor.AHSBColor.FromARGBHex("zz"))
 
         Assert.Equal(Color.FromArgb(151, 151, 151), HSBColor.AdjustBrightness(Color.FromArgb(100, 100, 100), 20))
     End Sub
