@@ -42,7 +42,7 @@ Public Class RectangleEditor
     ''' <summary>
     ''' Shared by both swatches; cancelling the colour dialog keeps the panel's colour.
     ''' </summary>
-    Private Sub Panel1_Click(sender As Object, e As EventArgs) Handles pnlBorderColor.Click, pnlFillColor.Click
+    Private Sub ColorPanel_Click(sender As Object, e As EventArgs) Handles pnlBorderColor.Click, pnlFillColor.Click
         Dim pnl As Panel = sender
         Using frm As New ColorDialog()
             frm.Color = pnl.BackColor
