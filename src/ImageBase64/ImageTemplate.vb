@@ -68,7 +68,7 @@ Partial Public Class ImageTemplate
             ' The reason for the failure reaches the caller only through Messages. The exception
             ' thrown carries the fixed default text.
             If Messages IsNot Nothing Then
-                Messages.Add(Me.GetType.Name.ToString & ": " & ex.Message)
+                Messages.Add(Me.GetType.Name & ": " & ex.Message)
             End If
             Throw New StringToBitmapConvertionException()
         End Try

@@ -82,11 +82,8 @@ Public Class PageMaker2
         If PictureBox1.Image Is Nothing Then Exit Sub
         If Elements.Count <= 0 Then Exit Sub
 
-        Dim xPos As Integer = -1
-        Dim yPos As Integer = -1
-
-        xPos = e.X
-        yPos = e.Y
+        Dim xPos As Integer = e.X
+        Dim yPos As Integer = e.Y
 
         ' With CenterImage a smaller image sits in the middle of the box. For example, box height
         ' 287 and image height 187 give an offset of 50, which makes yPos relative to the image.
@@ -112,11 +109,8 @@ Public Class PageMaker2
         If PictureBox1.Image Is Nothing Then Exit Sub
         If Elements.Count <= 0 Then Exit Sub
 
-        Dim xPos As Integer = -1
-        Dim yPos As Integer = -1
-
-        xPos = e.X
-        yPos = e.Y
+        Dim xPos As Integer = e.X
+        Dim yPos As Integer = e.Y
 
         If PictureBox1.Image.Height < PictureBox1.Height Then
             yPos -= ((PictureBox1.Height - PictureBox1.Image.Height) / 2)
@@ -169,7 +163,6 @@ Public Class PageMaker2
 
             img.DrawRectangle(MyPen, MyRect)
             Dim myfont As New Font("Tahoma", 16, FontStyle.Regular, GraphicsUnit.Pixel)
-            Dim MySize = img.MeasureString(MyText, myfont)
             Dim MyFormat As New StringFormat
             With MyFormat
                 .LineAlignment = StringAlignment.Center
@@ -311,7 +304,7 @@ Public Class PageMaker2
         Try
             ' This is a trial render only to collect render messages; the bitmap is discarded. An
             ' exception here is ignored, so loading still reports success.
-            Using Rendered As Bitmap = Canvas.GetBitmap(Elements, MyRenderMessages), Test As New Bitmap(Rendered)
+            Using Rendered As Bitmap = Canvas.GetBitmap(Elements, MyRenderMessages)
             End Using
         Catch ex As Exception
         End Try

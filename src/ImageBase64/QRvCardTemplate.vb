@@ -57,7 +57,6 @@ Public Class QRvCardTemplate
         End If
     End Function
     Public Overrides Function RenderElement(ByRef CanvasContextHandler As Drawing.Graphics, Optional ByRef Messages As List(Of String) = Nothing) As Boolean
-        Dim UrlQuery As String = "" 'Content data for the qr code
         ' Lines are separated by LF only, empty fields are left out, and END:VCARD has no trailing
         ' newline. For example, Name "A" and Phone "123" give BEGIN:VCARD, VERSION:2.1, N:A,
         ' TEL:123, END:VCARD.
@@ -69,7 +68,6 @@ Public Class QRvCardTemplate
         vCardData &= If(String.IsNullOrEmpty(Me.Email), "", "EMAIL:" & Me.Email & ControlChars.Lf)
         vCardData &= If(String.IsNullOrEmpty(Me.Organization), "", "ORG:" & Me.Organization & ControlChars.Lf)
         vCardData &= If(String.IsNullOrEmpty(Me.Phone), "", "TEL:" & Me.Phone & ControlChars.Lf)
-        vCardData &= UrlQuery
         vCardData &= "END:VCARD"
 
 

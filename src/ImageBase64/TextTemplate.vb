@@ -45,7 +45,7 @@ Public Class TextTemplate
             If Striked Then Style = Style Or FontStyle.Strikeout
             If Underlined Then Style = Style Or FontStyle.Underline
 
-            Return New Font(Me.FontFamily, CSng(Me.FontSize), Style)
+            Return New Font(Me.FontFamily, Me.FontSize, Style)
         End Get
     End Property
 

@@ -68,15 +68,11 @@ Namespace PriteMex.UI.Controls
             End Select
 
             Using bg As New SolidBrush(overlay)
-                Dim bc As New Pen(bg, BorderSize)
-                bc.Alignment = PenAlignment.Inset
-                Using borderPen As Pen = bc
+                Using borderPen As New Pen(bg, BorderSize) With {.Alignment = PenAlignment.Inset}
                     With e.Graphics
                         .TextRenderingHint = TextRenderingHint.ClearTypeGridFit
                         If Not TransparencyEnabled Then
                             .Clear(stateBackColor)
-                        Else
-
                         End If
                         TextRenderer.DrawText(e.Graphics, Me.Text, Me.Font, Me.DisplayRectangle, stateForeColor, HorizontalCenter Or VerticalCenter)
                         If BorderSize > 0 Then
@@ -529,7 +525,7 @@ Namespace PriteMex.UI.Controls
                 End Select
             Finally
                 If fontsizeSmall IsNot Nothing Then
-                    CType(fontsizeSmall, IDisposable).Dispose()
+                    fontsizeSmall.Dispose()
                 End If
             End Try
         End Sub
@@ -545,8 +541,7 @@ Namespace PriteMex.UI.Controls
         Public Property Mode As SwitchMode = SwitchMode.ToggleSwitch
         Public Shadows ReadOnly Property DefaultSize As Size
             Get
-                Dim defSize As New Size(110, 26)
-                Return defSize
+                Return New Size(110, 26)
             End Get
         End Property
 
