@@ -512,11 +512,11 @@ Namespace PriteMex.UI.Controls
                         End Using
                     Case SwitchMode.ToggleButton
                         Using brh As New SolidBrush(overlay), brp As New SolidBrush(ForeColor)
-                            Using ptn As Pen = New Pen(boxBackColor, 3) With {.Alignment = System.Drawing.Drawing2D.PenAlignment.Inset}
+                            Using ptn As Pen = New Pen(boxBackColor, borderSize) With {.Alignment = System.Drawing.Drawing2D.PenAlignment.Inset}
                                 Dim textSize As Size = TextRenderer.MeasureText(e.Graphics, Text, fontsizeSmall)
                                 ' Toggle-button text uses the state colour instead of
                                 ' Me.ForeColor; Checked only changes the colours.
-                                Dim buttonBox As New Rectangle((prop_BoxPadding + 3), 0, textSize.Width + prop_BoxPadding, Height)
+                                Dim buttonBox As New Rectangle((prop_BoxPadding + borderSize), 0, textSize.Width + prop_BoxPadding, Height)
                                 e.Graphics.FillRectangle(brh, boxArea)
                                 e.Graphics.DrawRectangle(ptn, boxArea)
                                 TextRenderer.DrawText(e.Graphics, Me.Text, Me.Font, buttonBox, brp.Color, TextFormatFlags.VerticalCenter)
